@@ -143,8 +143,8 @@ Public Class frmSettings2
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
         ' Check if the Sounds directory exist
-        If Not System.IO.File.Exists(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) & "\Sounds\") Then
-            System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) & "\Sounds\")
+        If Not System.IO.File.Exists(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\Sounds\") Then
+            System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\Sounds\")
         End If
         If Not System.IO.File.Exists("\My Documents\Sounds\") Then
             System.IO.Directory.CreateDirectory("\My Documents\Sounds\")
