@@ -370,16 +370,16 @@ procMsgErr:
         If wxType(paSound).atAwipsWave = True Then
             paAFOS = Trim(paAFOS)
             If File.Exists(Path.GetDirectoryName( _
-                    Assembly.GetExecutingAssembly().GetName().CodeBase) _
+                    Assembly.GetExecutingAssembly().Location) _
                     & "\Sounds\" & paAFOS & ".wav") Then
                 lpSndFile = Path.GetDirectoryName( _
-                    Assembly.GetExecutingAssembly().GetName().CodeBase) _
+                    Assembly.GetExecutingAssembly().Location) _
                     & "\Sounds\" & paAFOS & ".wav"
             ElseIf File.Exists(Path.GetDirectoryName( _
-                    Assembly.GetExecutingAssembly().GetName().CodeBase) _
+                    Assembly.GetExecutingAssembly().Location) _
                     & "\Sounds\" & Microsoft.VisualBasic.Left(paAFOS, 3) & ".wav") Then
                 lpSndFile = Path.GetDirectoryName( _
-                    Assembly.GetExecutingAssembly().GetName().CodeBase) _
+                    Assembly.GetExecutingAssembly().Location) _
                     & "\Sounds\" & Microsoft.VisualBasic.Left(paAFOS, 3) & ".wav"
             End If
         End If
