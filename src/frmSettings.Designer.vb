@@ -94,7 +94,7 @@ Partial Class frmSettings
         Me.lblPortBackup.Location = New System.Drawing.Point(8, 84)
         Me.lblPortBackup.Name = "lblPortBackup"
         Me.lblPortBackup.Size = New System.Drawing.Size(64, 20)
-        Me.lblPortBackup.Text = "Backup Port"
+        Me.lblPortBackup.Text = "Bk. Port"
         '
         'txtPortBackup
         '
