@@ -114,7 +114,7 @@ Public Class ConnectionTests
     Public Sub KeepAliveSendsZWhileConnected()
         Using server As New TestServer
             Dim main As frmWxPda = StartMain(server.Port)
-            Dim handshake As String = Connect(main, server)
+            Connect(main, server)
             Assert.True(WaitFor(Function() main.timKeepAlive.Enabled))
             Assert.Equal(180000, main.timKeepAlive.Interval)
             main.timKeepAlive.Interval = 50
