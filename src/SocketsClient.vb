@@ -37,6 +37,7 @@ Public Class SocketsClient
     Private Sub Run(ByVal runClient As TcpClient, ByVal Address As String, ByVal Port As Integer)
         Dim buffer(4095) As Byte
         Dim count As Integer
+        Dim failure As Exception = Nothing
         Try
             runClient.Connect(Address, Port)
             RaiseEvent onConnect()
@@ -46,22 +47,22 @@ Public Class SocketsClient
                 RaiseEvent onDataArrival(wire.GetString(buffer, 0, count), count)
             Loop
         Catch ex As Exception
-            ' A connection that the program closed itself ends here without an event.
-            If runClient IsNot client Then Exit Sub
-            client = Nothing
-            runClient.Close()
-            Dim sockErr As SocketException = TryCast(If(TypeOf ex Is SocketException, ex, ex.InnerException), SocketException)
-            If sockErr IsNot Nothing Then
-                RaiseEvent onSocketError(sockErr.ErrorCode, sockErr.Message)
-            Else
-                RaiseEvent onError(ex.Message)
-            End If
-            Exit Sub
+            failure = ex
         End Try
-        If runClient Is client Then
-            client = Nothing
-            runClient.Close()
+
+        ' A connection that the program closed itself ends here without an event.
+        If runClient IsNot client Then Exit Sub
+        client = Nothing
+        runClient.Close()
+        If failure Is Nothing Then
             RaiseEvent onDisconnect()
+            Exit Sub
+        End If
+        Dim sockErr As SocketException = TryCast(If(TypeOf failure Is SocketException, failure, failure.InnerException), SocketException)
+        If sockErr IsNot Nothing Then
+            RaiseEvent onSocketError(sockErr.ErrorCode, sockErr.Message)
+        Else
+            RaiseEvent onError(failure.Message)
         End If
     End Sub
 
