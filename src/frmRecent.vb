@@ -3,7 +3,7 @@ Public Class frmRecent
     Private gfOwnerForm As frmWxPda
 
     ''' <summary>
-    ''' Must be set before the user presses a key in the list, since the request is sent through
+    ''' Must be set before the user presses Enter in the list, since the request is sent through
     ''' this form's connection.
     ''' </summary>
     Public WriteOnly Property MyOwner() As frmWxPda
@@ -33,6 +33,9 @@ Public Class frmRecent
     Private Sub lstRecent_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles lstRecent.KeyPress
         Dim strTitle As String = String.Empty
 
+        ' Only Enter requests the selected product.
+        If e.KeyChar <> ChrW(13) Then Exit Sub
+
         ' Refreshing stops so the list is not cleared while the selected item is read; it restarts
         ' at the end.
         timUpdate.Enabled = False
@@ -40,6 +43,7 @@ Public Class frmRecent
             ' With nothing selected SelectedIndex is -1 and the lookup throws.
             strTitle = Me.lstRecent.Items(Me.lstRecent.SelectedIndex).ToString
         Catch ex As Exception
+            timUpdate.Enabled = True
             Exit Sub
         End Try
 

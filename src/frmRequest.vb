@@ -8,8 +8,8 @@ Public Class frmRequest
     End Sub
 
     Private Sub mnuRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRequest.Click
-        ' An empty code sends nothing.
-        If Me.txtProduct.Text.Length > 0 Then
+        ' An empty or blank code sends nothing.
+        If Me.txtProduct.Text.Trim.Length > 0 Then
             Me.txtBox.Text = "Requesting " + Me.txtProduct.Text
             If gfMainForm.WinSock.Connected Then
                 ' Same request format that frmRecent sends: "P", upper-case code, ChrW(255).

@@ -160,6 +160,7 @@ Public Class frmSettings2
             ' blocking the form.
             PlaySound(txtWave.Text, IntPtr.Zero, &H20000 Or &H1)
         End If
+        oFile.Dispose()
     End Sub
 
     Private Sub lblFore_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblFore.SelectedIndexChanged

@@ -609,6 +609,7 @@ errDataArr:
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
         Dim frmAlarm As New frmAlarms
         frmAlarm.ShowDialog()
+        frmAlarm.Dispose()
         Windows.Forms.Cursor.Current = Cursors.Default
     End Sub
 
@@ -635,6 +636,7 @@ errDataArr:
         Dim RecentForm As New frmRecent
         RecentForm.MyOwner = Me
         RecentForm.ShowDialog()
+        RecentForm.Dispose()
     End Sub
 
 

@@ -83,8 +83,11 @@ Public Class ConnectionTests
             recent.Show()
             Assert.Equal({"BBB", "AAA"}, recent.lstRecent.Items.Cast(Of String).ToArray)
             recent.lstRecent.SelectedIndex = 1
-            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(recent.lstRecent, {New KeyPressEventArgs(ChrW(13))})
+            Dim onKeyPress As Reflection.MethodInfo = GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            ' Only Enter requests: another key sends nothing and opens no Request window.
+            onKeyPress.Invoke(recent.lstRecent, {New KeyPressEventArgs("a"c)})
+            Assert.Null(gfRequest)
+            onKeyPress.Invoke(recent.lstRecent, {New KeyPressEventArgs(ChrW(13))})
             server.ReceiveUntil("PAAA" & ChrW(255))
             Assert.True(gfRequest.Visible)
             Assert.Equal("AAA", gfRequest.txtProduct.Text)
