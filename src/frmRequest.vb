@@ -11,7 +11,8 @@ Public Class frmRequest
         ' An empty or blank code sends nothing.
         If Me.txtProduct.Text.Trim.Length > 0 Then
             Me.txtBox.Text = "Requesting " + Me.txtProduct.Text
-            If gfMainForm.WinSock.Connected Then
+            ' WinSock is Nothing until the first connect, 5 s after start.
+            If Not gfMainForm.WinSock Is Nothing AndAlso gfMainForm.WinSock.Connected Then
                 ' Same request format that frmRecent sends: "P", upper-case code, ChrW(255).
                 gfMainForm.WinSock.SendData("P" + Me.txtProduct.Text.Trim.ToUpper + ChrW(255))
             Else

@@ -50,9 +50,12 @@ Public Class ConnectionTests
     Public Sub RequestSendsCodeAndReplyFillsRequestBox()
         Using server As New TestServer
             Dim main As frmWxPda = StartMain(server.Port)
-            Connect(main, server)
+            ' Before the first connect, in the first 5 s, the box says there is no connection.
             main.mnuRequest.PerformClick()
             gfRequest.txtProduct.Text = " torabc"
+            gfRequest.mnuRequest.PerformClick()
+            Assert.Equal("You are not connected to the Weather Message server.", gfRequest.txtBox.Text)
+            Connect(main, server)
             gfRequest.mnuRequest.PerformClick()
             Assert.EndsWith(MsgChar & "PTORABC" & ChrW(255), server.ReceiveUntil("PTORABC"))
 
