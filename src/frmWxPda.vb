@@ -54,7 +54,7 @@ Public Class frmWxPda
                                         "|")
             With wxType(iCtr)
                 .atWave = setAt(0)
-                .atStyle = (setAt(1))
+                .atStyle = setAt(1)
                 .atPopUp = CBool(setAt(2))
                 .atOnTop = CBool(setAt(3))
                 .atColorFore = CInt(setAt(4))
@@ -119,7 +119,7 @@ Public Class frmWxPda
                         wxLastType = -1
                         wxLastDesc = String.Empty
                     Else
-                        .SelectedText = "".PadLeft(clMaxRecentProducts, Chr(151)) & vbNewLine
+                        .SelectedText = "".PadLeft(40, Chr(151)) & vbNewLine
                     End If
                     .SelectionStart = 0
                     .SelectedText = "Device is not connected to the internet or lan." & _
@@ -145,7 +145,7 @@ Public Class frmWxPda
                 wxLastType = -1
                 wxLastDesc = String.Empty
             Else
-                .SelectedText = "".PadLeft(clMaxRecentProducts, Chr(151)) & vbNewLine
+                .SelectedText = "".PadLeft(40, Chr(151)) & vbNewLine
             End If
             .SelectionStart = 0
             .SelectedText = "Connecting to Host" & vbNewLine
@@ -187,7 +187,7 @@ ConnectMsgErr:
         Dim wxText As String
         Dim wxQueType As String
         Dim wxRecent As String
-        Dim MsgAraay() As String
+        Dim MsgArray() As String
 
         wxRecentMSG = MsgData
         wxQueType = String.Empty
@@ -201,23 +201,23 @@ ConnectMsgErr:
         ' exist, so a message with fewer than 12 fields raises an error and is only reported by
         ' procMsgErr.
         If MsgData.IndexOf(MsgChar) <> -1 Then
-            MsgAraay = Split(Microsoft.VisualBasic.Right(MsgData, MsgData.Length - 1), InputChar)
-            wxQueType = MsgAraay(0)
-            wxType = CInt(MsgAraay(1))
-            wxAFOS = CStr(MsgAraay(2))
-            wxcTime = CStr(MsgAraay(3))
-            wxText = CStr(MsgAraay(4))
-            wxAFOSDesc = CStr(MsgAraay(5))
+            MsgArray = Split(Microsoft.VisualBasic.Right(MsgData, MsgData.Length - 1), InputChar)
+            wxQueType = MsgArray(0)
+            wxType = CInt(MsgArray(1))
+            wxAFOS = MsgArray(2)
+            wxcTime = MsgArray(3)
+            wxText = MsgArray(4)
+            wxAFOSDesc = MsgArray(5)
             ' If the expiry is not a date, wxExpire keeps the default Date value. That is earlier
             ' than 2000, so the message never becomes an active alarm.
-            If IsDate(MsgAraay(6)) = True Then
-                wxExpire = CDate(MsgAraay(6)).ToLocalTime
+            If IsDate(MsgArray(6)) = True Then
+                wxExpire = CDate(MsgArray(6)).ToLocalTime
             Else
-                MsgAraay(6) = "1/1/1900"
+                MsgArray(6) = "1/1/1900"
             End If
-            wxCounty = CStr(MsgAraay(7))
-            wxRecent = MsgAraay(10)
-            wxRecentMSG = MsgAraay(11)
+            wxCounty = MsgArray(7)
+            wxRecent = MsgArray(10)
+            wxRecentMSG = MsgArray(11)
         End If
 
         ' Replies to a request only fill the request form. They do not sound an alarm, are not
@@ -387,8 +387,6 @@ procMsgErr:
         ' While a looping sound is flagged as playing, new alarms stay silent but still change the
         ' colours. "Once" never sets the flag.
         If wxPlayingSound = False Then
-            Dim blnContinous As Boolean
-
             ' The style must match the stored text exactly, including "Continous". Any other value
             ' plays once.
             Select Case sstyle
@@ -401,11 +399,9 @@ procMsgErr:
                     timSoundAlarm.Interval = 60000
                     timSoundAlarm.Enabled = True
                     wxPlayingSound = True
-                    blnContinous = True
                 Case "Continous"
                     PlaySound(lpSndFile, IntPtr.Zero, SND_FILENAME Or SND_ASYNC Or SND_LOOP)
                     wxPlayingSound = True
-                    blnContinous = True
                 Case Else
                     PlaySound(lpSndFile, IntPtr.Zero, SND_FILENAME Or SND_ASYNC)
             End Select
@@ -534,7 +530,7 @@ errDataArr:
         ' The loop runs backwards so RemoveAt does not skip the entry after one it removes. An
         ' alarm is dropped 15 minutes after it expires.
         For ipCtr = wxAlarms.Count - 1 To 0 Step -1
-            wxAct = CType(wxAlarms(ipCtr), wxActiveAlarm)
+            wxAct = wxAlarms(ipCtr)
             TimeDif = wxAct.aaExpireDate.Subtract(Now)
             If TimeDif.TotalMinutes < -15 Then
                 wxAlarms.RemoveAt(ipCtr)
@@ -598,11 +594,9 @@ errDataArr:
     ''' wxPlayingSound lets the next alarm play.
     ''' </summary>
     Private Sub mnuSilence_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSilence.Click, mnuExit.Click
-        Dim Syn As String = String.Empty
-        PlaySound(Syn, IntPtr.Zero, SND_ASYNC)
+        PlaySound(String.Empty, IntPtr.Zero, SND_ASYNC)
         timSoundAlarm.Enabled = False
         wxPlayingSound = False
-        Exit Sub
     End Sub
 
     Private Sub mnuAlarms_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAlarms.Click
