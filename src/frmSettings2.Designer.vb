@@ -33,8 +33,8 @@ Partial Class frmSettings2
         Me.lblColorBack = New System.Windows.Forms.Label
         Me.lblColorFore = New System.Windows.Forms.Label
         Me.cmdBrowse = New OpenNETCF.Windows.Forms.Button2
-        Me.lblFore = New System.Windows.Forms.ComboBox
-        Me.lblBack = New System.Windows.Forms.ComboBox
+        Me.cmbFore = New System.Windows.Forms.ComboBox
+        Me.cmbBack = New System.Windows.Forms.ComboBox
         Me.SuspendLayout()
         '
         'MainMenu1
@@ -152,19 +152,19 @@ Partial Class frmSettings2
         Me.cmdBrowse.TabIndex = 2
         Me.cmdBrowse.Text = "Browse"
         '
-        'lblFore
+        'cmbFore
         '
-        Me.lblFore.Location = New System.Drawing.Point(104, 128)
-        Me.lblFore.Name = "lblFore"
-        Me.lblFore.Size = New System.Drawing.Size(64, 22)
-        Me.lblFore.TabIndex = 32
+        Me.cmbFore.Location = New System.Drawing.Point(104, 128)
+        Me.cmbFore.Name = "cmbFore"
+        Me.cmbFore.Size = New System.Drawing.Size(64, 22)
+        Me.cmbFore.TabIndex = 32
         '
-        'lblBack
+        'cmbBack
         '
-        Me.lblBack.Location = New System.Drawing.Point(104, 152)
-        Me.lblBack.Name = "lblBack"
-        Me.lblBack.Size = New System.Drawing.Size(64, 22)
-        Me.lblBack.TabIndex = 33
+        Me.cmbBack.Location = New System.Drawing.Point(104, 152)
+        Me.cmbBack.Name = "cmbBack"
+        Me.cmbBack.Size = New System.Drawing.Size(64, 22)
+        Me.cmbBack.TabIndex = 33
         '
         'frmSettings2
         '
@@ -172,8 +172,8 @@ Partial Class frmSettings2
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(176, 180)
-        Me.Controls.Add(Me.lblBack)
-        Me.Controls.Add(Me.lblFore)
+        Me.Controls.Add(Me.cmbBack)
+        Me.Controls.Add(Me.cmbFore)
         Me.Controls.Add(Me.cmdBrowse)
         Me.Controls.Add(Me.lblColorBack)
         Me.Controls.Add(Me.lblColorFore)
@@ -201,6 +201,6 @@ Partial Class frmSettings2
     Friend WithEvents lblColorBack As System.Windows.Forms.Label
     Friend WithEvents lblColorFore As System.Windows.Forms.Label
     Friend WithEvents cmdBrowse As OpenNETCF.Windows.Forms.Button2
-    Friend WithEvents lblFore As System.Windows.Forms.ComboBox
-    Friend WithEvents lblBack As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbFore As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbBack As System.Windows.Forms.ComboBox
 End Class

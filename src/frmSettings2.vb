@@ -21,7 +21,7 @@ Public Class frmSettings2
         End Set
     End Property
 
-    Private Sub frmSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSettings2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Load current settings info
 
         Dim i As Integer
@@ -34,8 +34,8 @@ Public Class frmSettings2
         txtWave.Text = wsTempType(1).atWave
         cmbStyle.Text = wsTempType(1).atStyle
         chkProductToWave.Checked = wsTempType(1).atAwipsWave
-        lblFore.BackColor = Color.FromArgb(wsTempType(1).atColorFore)
-        lblBack.BackColor = Color.FromArgb(wsTempType(1).atColorBack)
+        cmbFore.BackColor = Color.FromArgb(wsTempType(1).atColorFore)
+        cmbBack.BackColor = Color.FromArgb(wsTempType(1).atColorBack)
 
         'Set Type Option
         cmbType.Text = "1"
@@ -50,23 +50,23 @@ Public Class frmSettings2
             ' Only properties of type Color become choices, without Transparent. Each name is both
             ' a dropdown item and a key in wColors.
             If prop.PropertyType.Name = "Color" And prop.Name <> "Transparent" Then
-                lblFore.Items.Add(prop.Name)
-                lblBack.Items.Add(prop.Name)
-                Dim MyEditor As MethodInfo = prop.GetGetMethod()
+                cmbFore.Items.Add(prop.Name)
+                cmbBack.Items.Add(prop.Name)
+                Dim getter As MethodInfo = prop.GetGetMethod()
                 ' The Color properties are shared, so the object passed to Invoke is ignored.
-                Dim thisColor As Color = CType(MyEditor.Invoke(Color.AliceBlue, Nothing), Color)
+                Dim thisColor As Color = CType(getter.Invoke(Color.AliceBlue, Nothing), Color)
                 ' Or an empty Color.
 
 
 
                 wColors.Add(prop.Name, thisColor)
 
-                If lblFore.BackColor = thisColor Then
-                    lblFore.Text = prop.Name
+                If cmbFore.BackColor = thisColor Then
+                    cmbFore.Text = prop.Name
                 End If
 
-                If lblBack.BackColor = thisColor Then
-                    lblBack.Text = prop.Name
+                If cmbBack.BackColor = thisColor Then
+                    cmbBack.Text = prop.Name
                 End If
 
             End If
@@ -92,8 +92,8 @@ Public Class frmSettings2
             .atWave = txtWave.Text
             .atStyle = cmbStyle.Text
             .atAwipsWave = chkProductToWave.Checked
-            .atColorBack = lblBack.BackColor.ToArgb
-            .atColorFore = lblFore.BackColor.ToArgb
+            .atColorBack = cmbBack.BackColor.ToArgb
+            .atColorFore = cmbFore.BackColor.ToArgb
         End With
 
 
@@ -123,8 +123,8 @@ Public Class frmSettings2
             .atWave = txtWave.Text
             .atStyle = cmbStyle.Text
             .atAwipsWave = chkProductToWave.Checked
-            .atColorBack = lblBack.BackColor.ToArgb
-            .atColorFore = lblFore.BackColor.ToArgb
+            .atColorBack = cmbBack.BackColor.ToArgb
+            .atColorFore = cmbFore.BackColor.ToArgb
         End With
 
 
@@ -134,8 +134,8 @@ Public Class frmSettings2
             txtWave.Text = .atWave
             cmbStyle.Text = .atStyle
             chkProductToWave.Checked = .atAwipsWave
-            lblBack.BackColor = Color.FromArgb(.atColorBack)
-            lblFore.BackColor = Color.FromArgb(.atColorFore)
+            cmbBack.BackColor = Color.FromArgb(.atColorBack)
+            cmbFore.BackColor = Color.FromArgb(.atColorFore)
         End With
     End Sub
 
@@ -158,20 +158,20 @@ Public Class frmSettings2
             txtWave.Text = oFile.SelectedFile
             ' This is the file-name flag with the async flag, so the preview plays without
             ' blocking the form.
-            PlaySound(txtWave.Text, IntPtr.Zero, &H20000 Or &H1)
+            PlaySound(txtWave.Text, IntPtr.Zero, SND_FILENAME Or SND_ASYNC)
         End If
         oFile.Dispose()
     End Sub
 
-    Private Sub lblFore_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblFore.SelectedIndexChanged
-        If lblFore.Text.Length > 0 Then
-            lblFore.BackColor = wColors.Item(lblFore.Text)
+    Private Sub cmbFore_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbFore.SelectedIndexChanged
+        If cmbFore.Text.Length > 0 Then
+            cmbFore.BackColor = wColors.Item(cmbFore.Text)
         End If
     End Sub
 
-    Private Sub lblBack_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblBack.SelectedIndexChanged
-        If lblBack.Text.Length > 0 Then
-            lblBack.BackColor = wColors.Item(lblBack.Text)
+    Private Sub cmbBack_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbBack.SelectedIndexChanged
+        If cmbBack.Text.Length > 0 Then
+            cmbBack.BackColor = wColors.Item(cmbBack.Text)
         End If
     End Sub
 End Class

@@ -27,7 +27,7 @@ Public Class FormTests
         page2.txtWave.Text = "\w.wav"
         page2.cmbStyle.Text = "1 Minute"
         page2.chkProductToWave.Checked = True
-        page2.lblFore.Text = "Red"
+        page2.cmbFore.Text = "Red"
         page2.mnuNext.PerformClick()
 
         Dim page3 As New frmSettings3
